@@ -180,7 +180,7 @@ Public Class GT8SteuerungFrm
 
         Do
             ' Für spätere Berechnung wich kurz ist diese Funktion ausgeführt wurde
-            ExecutionStart = Timer
+            ExecutionStart = DateAndTime.Timer
 
             Tastatur.UpdateKeyboardState()
             Joystick.UpdateJoystickState()
@@ -200,7 +200,7 @@ Public Class GT8SteuerungFrm
             End If
 
             ' Erste Berechnung, die Hauptschleife soll mind. 50ms dauern
-            ExecutionEnd = Timer
+            ExecutionEnd = DateAndTime.Timer
             ' Timer is seconds since midnight, so this gives milliseconds. The sleep pads each
             ' pass to at least 50 ms, and a longer pass is not shortened.
             ExecutionLength = (ExecutionEnd - ExecutionStart) * 1000

@@ -141,4 +141,41 @@ namespace LoksimControl
             global::System.GC.SuppressFinalize(this);
         }
     }
+
+    [global::System.Runtime.InteropServices.Guid("35F2D309-C825-4FAD-BEE7-CA6F5E51101A")]
+    [global::System.Runtime.InteropServices.CoClass(typeof(LoksimAutoServerClass))]
+    [global::System.Runtime.InteropServices.ComImport()]
+    public interface LoksimAutoServer : ILoksimAutoServer, ILoksimAutoServerEvents_Event
+    {
+    }
+
+    [global::System.Runtime.InteropServices.InterfaceType(global::System.Runtime.InteropServices.ComInterfaceType.InterfaceIsIDispatch)]
+    [global::System.Runtime.InteropServices.TypeLibType(((short)4096))]
+    [global::System.Runtime.InteropServices.Guid("EC0B0BD3-A000-41B0-A325-C84F27EA5E54")]
+    [global::System.Runtime.InteropServices.ComImport()]
+    public interface ILoksimAutoServerEvents
+    {
+    }
+
+    [global::System.Runtime.InteropServices.ComEventInterface(typeof(ILoksimAutoServerEvents), typeof(ILoksimAutoServerEvents_EventProvider))]
+    [global::System.Runtime.InteropServices.TypeLibType(((short)16))]
+    [global::System.Runtime.InteropServices.ComVisible(false)]
+    public interface ILoksimAutoServerEvents_Event
+    {
+    }
+
+    internal sealed partial class ILoksimAutoServerEvents_EventProvider
+    {
+        public void Finalize()
+        {
+            // Unadvises every sink helper by its cookie, then releases the connection point.
+            if (m_ConnectionPoint == null)
+                return;
+            foreach (ILoksimAutoServerEvents_SinkHelper sinkHelper in m_aEventSinkHelpers)
+                m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
+            global::System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
+            m_ConnectionPoint = null;
+            m_aEventSinkHelpers = null;
+        }
+    }
 }

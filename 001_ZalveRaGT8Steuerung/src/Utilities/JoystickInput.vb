@@ -62,7 +62,7 @@ Namespace Utilities
         End Property
 
 
-        Public ReadOnly Property Buttons(ByVal Number As Byte) As Boolean
+        Default Public ReadOnly Property Buttons(ByVal Number As Byte) As Boolean
             Get
                 If ButtonsState IsNot Nothing Then
                     ' Number must be below the length of the button array. Before the first
