@@ -108,6 +108,11 @@ Public Class TestRig
         WaitFor(Function() Ticks > last, "the labels")
     End Sub
 
+    ''' <summary>The keys sent, each once, in the order of Loksim3D's key list.</summary>
+    Public Function KeysSent() As String
+        Return String.Join(" ", Keys().Distinct().OrderBy(Function(k) k))
+    End Function
+
     Public Function Keys() As List(Of Key)
         Dim file As String = Path.Combine(Folder, "keys.txt")
         If Not System.IO.File.Exists(file) Then Return New List(Of Key)
@@ -129,14 +134,25 @@ Public Class TestRig
         Process.Start("xdotool", If(down, "keydown ", "keyup ") & key).WaitForExit()
     End Sub
 
-    Public Sub Dispose() Implements IDisposable.Dispose
+    ''' <summary>Ends the form with its control loop, which otherwise runs as long as the program.</summary>
+    Private Sub Close()
         If Form IsNot Nothing Then
-            ' The control loop runs as long as the program; a test ends it with its form.
             Dim simThread As Thread = GetType(GT8SteuerungFrm).GetField("SimThread", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Form)
             simThread.Abort()
             simThread.Join()
             Form.Dispose()
         End If
+    End Sub
+
+    ''' <summary>Ends the form and starts it anew with the settings read back, as a new start of the program.</summary>
+    Public Sub Restart()
+        Close()
+        App.Settings.Reload()
+        Open()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Close()
         Console.SetOut(SavedOut)
         Directory.Delete(Folder, True)
     End Sub
