@@ -17,6 +17,7 @@ Public Class TestRig
     Private ReadOnly Sound As New StringWriter
     Private ReadOnly SavedOut As TextWriter = Console.Out
     Private Ticks As Integer
+    Private KeysBefore As Integer
 
     Public Sub New()
         Directory.CreateDirectory(Folder)
@@ -24,7 +25,11 @@ Public Class TestRig
         Environment.SetEnvironmentVariable("LOKSIM_KEYS", Path.Combine(Folder, "keys.txt"))
         Environment.SetEnvironmentVariable("DIRECTX_JOYSTICKS", Path.Combine(Folder, "joysticks.txt"))
         Console.SetOut(Sound)
-        App.Settings.Reset()
+        ' Every setting back to its default, in memory and saved: Mono's Reset keeps saved values.
+        For Each setting As Configuration.SettingsProperty In App.Settings.Properties
+            App.Settings(setting.Name) = ComponentModel.TypeDescriptor.GetConverter(setting.PropertyType).ConvertFromInvariantString(setting.DefaultValue)
+        Next
+        App.Settings.Save()
         Joystick(0)
     End Sub
 
@@ -96,13 +101,13 @@ Public Class TestRig
     End Sub
 
     ''' <summary>
-    ''' Lets the control loop act on the inputs just written: one pass reads them, the keys are
-    ''' cleared, one more whole pass runs and the labels are refreshed. Keys then holds what a pass
-    ''' with these inputs sends.
+    ''' Lets the control loop act on the inputs just written: a pass reads them, the keys sent so far
+    ''' are set aside, one more whole pass runs and the labels are refreshed. Keys then holds what
+    ''' passes with these inputs send.
     ''' </summary>
     Public Sub Settle()
         Passes(2)
-        System.IO.File.Delete(Path.Combine(Folder, "keys.txt"))
+        KeysBefore = AllKeys().Count
         Passes(2)
         Dim last As Integer = Ticks
         WaitFor(Function() Ticks > last, "the labels")
@@ -113,10 +118,18 @@ Public Class TestRig
         Return String.Join(" ", Keys().Distinct().OrderBy(Function(k) k))
     End Function
 
+    ''' <summary>The keys sent since the last Settle set the earlier ones aside.</summary>
     Public Function Keys() As List(Of Key)
+        Return AllKeys().Skip(KeysBefore).ToList()
+    End Function
+
+    ''' <summary>The key file, read while the control loop may write to it.</summary>
+    Private Function AllKeys() As List(Of Key)
         Dim file As String = Path.Combine(Folder, "keys.txt")
         If Not System.IO.File.Exists(file) Then Return New List(Of Key)
-        Return System.IO.File.ReadAllLines(file).Where(Function(l) l <> "").Select(Function(l) CType(CInt(l), Key)).ToList()
+        Using reader As New StreamReader(New FileStream(file, FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
+            Return reader.ReadToEnd().Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Select(Function(l) CType(CInt(l), Key)).ToList()
+        End Using
     End Function
 
     ''' <summary>Whether the sound buffer (1 horn, 2 bell) is playing, from its last line.</summary>
