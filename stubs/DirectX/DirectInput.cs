@@ -179,10 +179,15 @@ namespace Microsoft.DirectX.DirectInput
         internal static List<string[]> ReadJoysticks()
         {
             var joysticks = new List<string[]>();
-            if (File.Exists(JoystickFile))
+            try
+            {
                 foreach (string line in File.ReadAllLines(JoystickFile))
                     if (line.Split(';').Length == 8)
                         joysticks.Add(line.Split(';'));
+            }
+            catch (FileNotFoundException)
+            {
+            }
             return joysticks;
         }
 

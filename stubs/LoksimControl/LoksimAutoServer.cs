@@ -36,10 +36,17 @@ namespace LoksimControl
 
         private static Dictionary<string, string> ReadState()
         {
-            if (!File.Exists(StatePath))
+            string[] lines;
+            try
+            {
+                lines = File.ReadAllLines(StatePath);
+            }
+            catch (FileNotFoundException)
+            {
                 return null;
+            }
             var state = new Dictionary<string, string>();
-            foreach (string line in File.ReadAllLines(StatePath))
+            foreach (string line in lines)
             {
                 int eq = line.IndexOf('=');
                 if (eq > 0)
