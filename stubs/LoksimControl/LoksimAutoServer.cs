@@ -90,7 +90,9 @@ namespace LoksimControl
 
         public virtual void SendKey(int KeyIndex)
         {
-            File.AppendAllText(KeysPath, KeyIndex + Environment.NewLine);
+            // Shared for reading and writing, so the key file can be read while keys are sent.
+            using (var keys = new StreamWriter(new FileStream(KeysPath, FileMode.Append, FileAccess.Write, FileShare.ReadWrite)))
+                keys.WriteLine(KeyIndex);
         }
     }
 }
