@@ -182,8 +182,11 @@ namespace Microsoft.DirectX.DirectInput
             try
             {
                 foreach (string line in File.ReadAllLines(JoystickFile))
-                    if (line.Split(';').Length == 8)
-                        joysticks.Add(line.Split(';'));
+                {
+                    string[] fields = line.Split(';');
+                    if (fields.Length == 8)
+                        joysticks.Add(fields);
+                }
             }
             catch (FileNotFoundException)
             {
@@ -253,9 +256,10 @@ namespace Microsoft.DirectX.DirectInput
             get
             {
                 var objects = new List<DeviceObjectInstance>();
+                int buttons = Caps.NumberButtons;
                 for (int i = 0; i < 6; i++)
                     objects.Add(new DeviceObjectInstance { ObjectId = (i << 8) | (int)DeviceObjectTypeFlags.Axis });
-                for (int i = 0; i < Caps.NumberButtons; i++)
+                for (int i = 0; i < buttons; i++)
                     objects.Add(new DeviceObjectInstance { ObjectId = (i << 8) | ButtonFlag });
                 return objects;
             }
