@@ -106,6 +106,8 @@ Public Class GT8SteuerungFrm
     ''' </summary>
     Private Sub UpdateCbSifa()
 
+        ' Die gewählte Sifa-Eingabe merken
+        Dim SifaAuswahl As Object = cbSifa.SelectedItem
         ' Sicherstellen, dass die Combobox aktualisiert wird
         cbSifa.BeginUpdate()
         ' Saubermachen
@@ -120,6 +122,10 @@ Public Class GT8SteuerungFrm
         cbSifa.Items.Add("Tastatur")
         ' Aktualisieren abschließen
         cbSifa.EndUpdate()
+        ' The Sifa input stays chosen where the list still has it; a button the new joystick lacks
+        ' is read no more.
+        cbSifa.SelectedItem = SifaAuswahl
+        SifaSelectedItem = cbSifa.SelectedItem
 
     End Sub
 
@@ -201,8 +207,10 @@ Public Class GT8SteuerungFrm
 
             ' Erste Berechnung, die Hauptschleife soll mind. 50ms dauern
             ExecutionEnd = DateAndTime.Timer
-            ' Timer is seconds since midnight, so this gives milliseconds. The sleep pads each
-            ' pass to at least 50 ms, and a longer pass is not shortened.
+            ' Timer is seconds since midnight, so this gives milliseconds; a pass across midnight,
+            ' where Timer starts again at 0, adds the day. The sleep pads each pass to at least
+            ' 50 ms, and a longer pass is not shortened.
+            If ExecutionEnd < ExecutionStart Then ExecutionEnd += 86400
             ExecutionLength = (ExecutionEnd - ExecutionStart) * 1000
 
             ' Jetzt Sicherstellen, dass es mindestens 50ms ausgeführt wird

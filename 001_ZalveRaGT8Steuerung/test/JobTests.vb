@@ -27,6 +27,8 @@ Public Class JobTests
     Public Sub ChoosingTheJoystickListsItsButtonsAndAxes()
         Using rig As New TestRig
             rig.Joystick(1000, "0000", x:=0)
+            ' A second joystick of the same make: X at full travel, two buttons, the second held.
+            System.IO.File.AppendAllLines(Environment.GetEnvironmentVariable("DIRECTX_JOYSTICKS"), {"Testjoystick;65535;32767;32767;32767;32767;32767;01"})
             rig.Open()
             Assert.DoesNotContain("Button 1", rig.Form.cbSifa.Items.Cast(Of String)())
             rig.Form.cbJoystickAuswahl.SelectedIndex = 0
@@ -36,6 +38,21 @@ Public Class JobTests
             Assert.Equal("-1000", rig.Form.LabelX.Text)
             Assert.Equal("1000", rig.Form.LabelY.Text)
             Assert.Equal("0", rig.Form.LabelZ.Text)
+
+            ' The Sifa input stays chosen on the other joystick where that has it; one it lacks is read no more.
+            rig.Form.cbSifa.SelectedItem = "Button 2"
+            rig.Form.cbJoystickAuswahl.SelectedIndex = 1
+            Assert.Equal("Button 2", rig.Form.cbSifa.SelectedItem)
+            Assert.Equal("Button 2", App.Settings.SifaAchse)
+            rig.Settle()
+            Assert.Equal("1000", rig.Form.LabelX.Text)
+            Assert.Equal("1000", rig.Form.Label5.Text)
+            rig.Form.cbJoystickAuswahl.SelectedIndex = 0
+            rig.Form.cbSifa.SelectedItem = "Button 4"
+            rig.Form.cbJoystickAuswahl.SelectedIndex = 1
+            Assert.Null(rig.Form.cbSifa.SelectedItem)
+            rig.Settle()
+            Assert.Equal("0", rig.Form.Label5.Text)
         End Using
     End Sub
 
@@ -245,8 +262,8 @@ Public Class JobTests
         button.PerformClick()
     End Sub
 
-    ''' <summary>Runs action, which shows a message box, closes the box and returns its text.</summary>
-    Friend Shared Function CloseMessageBox(ByVal action As Action) As String
+    ''' <summary>Runs action, which shows a message box, closes the box (or clicks its button answer) and returns its text.</summary>
+    Friend Shared Function CloseMessageBox(ByVal action As Action, Optional ByVal answer As String = Nothing) As String
         Dim message As String = Nothing
         Dim closer As New System.Windows.Forms.Timer With {.Interval = 50}
         AddHandler closer.Tick,
@@ -255,7 +272,7 @@ Public Class JobTests
                     If box.GetType().Name = "MessageBoxForm" Then
                         message = box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(box)
                         closer.Stop()
-                        box.Close()
+                        If answer Is Nothing Then box.Close() Else box.Controls.OfType(Of Button)().First(Function(b) b.Text = answer).PerformClick()
                         Exit For
                     End If
                 Next
@@ -310,6 +327,27 @@ Public Class JobTests
             Assert.Equal("Tastatur", rig.Form.cbFahrschalter.SelectedItem)
             Assert.Equal("Button 3", rig.Form.cbSifa.SelectedItem)
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub AnUnhandledErrorIsReportedAndIgnoreGoesOn()
+        Dim fault As Exception = Nothing
+        Try
+            Throw New InvalidOperationException("Testfehler")
+        Catch ex As InvalidOperationException
+            fault = ex
+        End Try
+        Dim args As New ApplicationServices.UnhandledExceptionEventArgs(True, fault)
+        ' What the program does with an error on its window's thread.
+        Dim message As String = CloseMessageBox(Sub() GetType(ApplicationServices.WindowsFormsApplicationBase).GetMethod("OnUnhandledException", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(App.Application, {args}), "Ignore")
+        Dim reports() As String = Directory.GetFiles(App.Application.Info.DirectoryPath, "*_Fehlerbericht_*.txt")
+        Try
+            Assert.Contains("Testfehler", message)
+            Assert.False(args.ExitApplication)
+            Assert.Contains("Testfehler", System.IO.File.ReadAllText(reports.Single()))
+        Finally
+            Array.ForEach(reports, AddressOf System.IO.File.Delete)
+        End Try
     End Sub
 
     <Fact>

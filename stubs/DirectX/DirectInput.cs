@@ -5,6 +5,7 @@
 // the working directory), one joystick a line: name;X;Y;Z;Rx;Ry;Rz;buttons, with the axes as raw
 // positions 0..65535 and the buttons as a row of 0/1, e.g. "Joystick;32767;32767;32767;32767;32767;32767;0000".
 // The file is re-read at each poll; a joystick gone from it is lost, as an unplugged device is.
+// Lines of the same name are devices of one product: a device is opened by its instance GUID.
 using System;
 using System.Collections.Generic;
 using System.Globalization;
@@ -99,7 +100,7 @@ namespace Microsoft.DirectX.DirectInput
     public struct DeviceInstance
     {
         public string InstanceName { get; internal set; }
-        public Guid ProductGuid { get; internal set; }
+        public Guid InstanceGuid { get; internal set; }
     }
 
     public struct DeviceObjectInstance
@@ -175,6 +176,16 @@ namespace Microsoft.DirectX.DirectInput
                 return new Guid(md5.ComputeHash(Encoding.UTF8.GetBytes(name)));
         }
 
+        /// <summary>A joystick's instance GUID: from its name and how many joysticks of that name come before it.</summary>
+        internal static Guid InstanceGuidOf(List<string[]> joysticks, int index)
+        {
+            int before = 0;
+            for (int i = 0; i < index; i++)
+                if (joysticks[i][0] == joysticks[index][0])
+                    before++;
+            return GuidOf(joysticks[index][0] + ";" + before);
+        }
+
         /// <summary>The file's joysticks, each as its fields split at ";".</summary>
         internal static List<string[]> ReadJoysticks()
         {
@@ -197,8 +208,9 @@ namespace Microsoft.DirectX.DirectInput
         public static List<DeviceInstance> GetDevices(DeviceClass deviceClass, EnumDevicesFlags flags)
         {
             var devices = new List<DeviceInstance>();
-            foreach (string[] joystick in ReadJoysticks())
-                devices.Add(new DeviceInstance { InstanceName = joystick[0], ProductGuid = GuidOf(joystick[0]) });
+            List<string[]> joysticks = ReadJoysticks();
+            for (int i = 0; i < joysticks.Count; i++)
+                devices.Add(new DeviceInstance { InstanceName = joysticks[i][0], InstanceGuid = InstanceGuidOf(joysticks, i) });
             return devices;
         }
     }
@@ -234,9 +246,10 @@ namespace Microsoft.DirectX.DirectInput
 
         private string[] Joystick()
         {
-            foreach (string[] joystick in Manager.ReadJoysticks())
-                if (Manager.GuidOf(joystick[0]) == guid)
-                    return joystick;
+            List<string[]> joysticks = Manager.ReadJoysticks();
+            for (int i = 0; i < joysticks.Count; i++)
+                if (Manager.InstanceGuidOf(joysticks, i) == guid)
+                    return joysticks[i];
             throw new InputLostException();
         }
 

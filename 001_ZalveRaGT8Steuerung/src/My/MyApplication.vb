@@ -17,6 +17,8 @@ Namespace My
 
                 If (result = System.Windows.Forms.DialogResult.Abort) Then
                     e.ExitApplication = True
+                Else
+                    e.ExitApplication = False
                 End If
             Catch
                 ' Ein schwerer Fehler ist aufgetreten

@@ -92,7 +92,7 @@ Namespace Utilities
                 cbDevices.Items.Add(Device.InstanceName)
                 ' SelectJoystick uses the ComboBox index as the index into this list, so both must
                 ' start empty and grow together.
-                JoystickGUIDs.Add(Device.ProductGuid)
+                JoystickGUIDs.Add(Device.InstanceGuid)
             Next
         End Sub
 
