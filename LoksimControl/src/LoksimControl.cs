@@ -6,7 +6,7 @@ namespace LoksimControl
     /// The TypeLibType flags mark this as a dispatch-capable interface imported from the
     /// simulator's type library; calls go through COM, not managed code.
     /// </summary>
-    [global::System.Runtime.InteropServices.TypeLibType(((short)4160))]
+    [global::System.Runtime.InteropServices.TypeLibType(global::System.Runtime.InteropServices.TypeLibTypeFlags.FDual | global::System.Runtime.InteropServices.TypeLibTypeFlags.FDispatchable)]
     [global::System.Runtime.InteropServices.Guid("35F2D309-C825-4FAD-BEE7-CA6F5E51101A")]
     [global::System.Runtime.InteropServices.ComImport()]
     public interface ILoksimAutoServer
@@ -55,7 +55,7 @@ namespace LoksimControl
     [global::System.Runtime.InteropServices.Guid("64CF4CD3-FA44-4606-B7FD-279BB59C51CA")]
     [global::System.Runtime.InteropServices.ClassInterface(global::System.Runtime.InteropServices.ClassInterfaceType.None)]
     [global::System.Runtime.InteropServices.ComSourceInterfaces("LoksimControl.ILoksimAutoServerEvents\0\0")]
-    [global::System.Runtime.InteropServices.TypeLibType(((short)2))]
+    [global::System.Runtime.InteropServices.TypeLibType(global::System.Runtime.InteropServices.TypeLibTypeFlags.FCanCreate)]
     [global::System.Runtime.InteropServices.ComImport()]
     public class LoksimAutoServerClass : ILoksimAutoServer, LoksimAutoServer, ILoksimAutoServerEvents_Event
     {
@@ -109,14 +109,12 @@ namespace LoksimControl
     {
         private void Init()
         {
-            global::System.Runtime.InteropServices.ComTypes.IConnectionPoint tempConnectionPoint = null;
-            // Connection point identifier for the event interface, given as raw GUID bytes;
-            // FindConnectionPoint looks up the container's outgoing event source by this value.
-            global::System.Guid temp = new global::System.Guid(new byte [] {  0xD3, 0x0B, 0x0B, 0xEC, 0x00, 0xA0, 0xB0, 0x41, 0xA3, 0x25, 0xC8, 0x4F, 0x27, 0xEA, 0x5E, 0x54 } );
+            // Connection point identifier: the event interface's GUID; FindConnectionPoint looks up
+            // the container's outgoing event source by this value.
+            global::System.Guid eventsGuid = typeof(ILoksimAutoServerEvents).GUID;
             // FindConnectionPoint throws through COM interop if the container does not expose this
             // event interface, so construction succeeds but Init can fail later.
-            m_ConnectionPointContainer.FindConnectionPoint(ref temp, out tempConnectionPoint);
-            m_ConnectionPoint = (global::System.Runtime.InteropServices.ComTypes.IConnectionPoint) tempConnectionPoint;
+            m_ConnectionPointContainer.FindConnectionPoint(ref eventsGuid, out m_ConnectionPoint);
             // Holds one sink helper per subscribed handler so each advise cookie can be found
             // again when the handler is removed.
             m_aEventSinkHelpers = new global::System.Collections.ArrayList();
@@ -150,7 +148,7 @@ namespace LoksimControl
     }
 
     [global::System.Runtime.InteropServices.InterfaceType(global::System.Runtime.InteropServices.ComInterfaceType.InterfaceIsIDispatch)]
-    [global::System.Runtime.InteropServices.TypeLibType(((short)4096))]
+    [global::System.Runtime.InteropServices.TypeLibType(global::System.Runtime.InteropServices.TypeLibTypeFlags.FDispatchable)]
     [global::System.Runtime.InteropServices.Guid("EC0B0BD3-A000-41B0-A325-C84F27EA5E54")]
     [global::System.Runtime.InteropServices.ComImport()]
     public interface ILoksimAutoServerEvents
@@ -158,7 +156,7 @@ namespace LoksimControl
     }
 
     [global::System.Runtime.InteropServices.ComEventInterface(typeof(ILoksimAutoServerEvents), typeof(ILoksimAutoServerEvents_EventProvider))]
-    [global::System.Runtime.InteropServices.TypeLibType(((short)16))]
+    [global::System.Runtime.InteropServices.TypeLibType(global::System.Runtime.InteropServices.TypeLibTypeFlags.FHidden)]
     [global::System.Runtime.InteropServices.ComVisible(false)]
     public interface ILoksimAutoServerEvents_Event
     {
