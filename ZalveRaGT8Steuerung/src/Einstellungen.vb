@@ -145,9 +145,8 @@ Public Class Einstellungen
 
     Private Sub ButtonTastatur_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonZeroKey.Click, ButtonEmergencyKey.Click, ButtonSifaKey.Click, ButtonDownKey.Click, ButtonUpKey.Click
         KeyCaptureFrm.ShowDialog(Me)
-        ' Codes 0 and 1 (Escape in DirectInput) and F1 are rejected. In that case the button keeps
-        ' its previous key.
-        If KeyCaptureFrm.PressedKey > 1 And KeyCaptureFrm.PressedKey <> Key.F1 Then
+        ' Code 0, Escape and F1 are rejected. In that case the button keeps its previous key.
+        If KeyCaptureFrm.PressedKey > Key.Escape And KeyCaptureFrm.PressedKey <> Key.F1 Then
             If sender Is ButtonUpKey Then
                 UpKey = KeyCaptureFrm.PressedKey
             ElseIf sender Is ButtonDownKey Then

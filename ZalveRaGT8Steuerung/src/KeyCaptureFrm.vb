@@ -18,10 +18,10 @@ Public Class KeyCaptureFrm
         Tastatur.UpdateKeyboardState()
         ' Checks codes 0 through 256 inclusive. If several keys trigger in one tick, PressedKey
         ' keeps the highest code.
-        For killme As Integer = 0 To &H100
-            If Tastatur.KeyTriggered(killme) Then
+        For KeyCode As Integer = 0 To &H100
+            If Tastatur.KeyTriggered(KeyCode) Then
                 PollTimer.Stop()
-                PressedKey = killme
+                PressedKey = KeyCode
                 Me.Close()
             End If
         Next
